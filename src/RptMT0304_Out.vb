@@ -1090,6 +1090,35 @@ Public Class RptMT0304_Out
             ByVal sender As Object, ByVal e As System.EventArgs _
             ) Handles GrpHead.Format
 
+        ' The closing sums start again for each store.
+        mdecSUM_T_KOSU = 0
+        mdecSUM_T_DKEIN = 0
+        mdecSUM_T_UKEIN = 0
+
+    End Sub
+
+    Private Sub GrpFDENP_Format( _
+            ByVal sender As Object, ByVal e As System.EventArgs _
+            ) Handles GrpFDENP.Format
+
+        ' Prints the slip sums and adds them to the store's closing sums.
+        lblSUM_D_KOSU.Value = mdecSUM_D_KOSU
+        lblSUM_D_DKEIN.Value = mdecSUM_D_DKEIN
+        lblSUM_D_UKEIN.Value = mdecSUM_D_UKEIN
+        mdecSUM_T_KOSU += mdecSUM_D_KOSU
+        mdecSUM_T_DKEIN += mdecSUM_D_DKEIN
+        mdecSUM_T_UKEIN += mdecSUM_D_UKEIN
+
+    End Sub
+
+    Private Sub GroupFooter1_Format( _
+            ByVal sender As Object, ByVal e As System.EventArgs _
+            ) Handles GroupFooter1.Format
+
+        lblSUM_T_KOSU.Value = mdecSUM_T_KOSU
+        lblSUM_T_DKEIN.Value = mdecSUM_T_DKEIN
+        lblSUM_T_UKEIN.Value = mdecSUM_T_UKEIN
+
     End Sub
 #End Region
 
