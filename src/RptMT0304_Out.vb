@@ -475,7 +475,7 @@ Public Class RptMT0304_Out
     ''
     ''明細データ取得処理
     ''
-    Private Sub RptMt0304_Out2_FetchData( _
+    Private Sub RptMt0304_Out_FetchData( _
                 ByVal sender As Object, ByVal eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs _
                 ) Handles Me.FetchData
 
