@@ -10,7 +10,10 @@ Public Class RptMT0304_Out
     ''' Row cursor into gDBTableM. FetchData reads the row at this index and then advances it.
     ''' </summary>
     Private mintI As Integer = 0
-    Private i As Integer = 1
+    ''' <summary>
+    ''' Line number within the current slip. Detail_Format shades the even lines.
+    ''' </summary>
+    Private mintDenpGyo As Integer = 1
     Private mintGyo As Integer
     Private mintDataMax As Integer
     ''' <summary>
@@ -446,8 +449,9 @@ Public Class RptMT0304_Out
         Fields.Add("GNEBI")
         Fields.Add("GTOTAL")
 
-        ' i restarts at 0, but GrpHDENP_Format sets it to 1 before the first detail line prints.
-        i = 0
+        ' mintDenpGyo restarts at 0, but GrpHDENP_Format sets it to 1 before the first detail line
+        ' prints.
+        mintDenpGyo = 0
         mintPage = 0
         mintGyo = 0
         mbln1LinePrint = True
@@ -725,14 +729,14 @@ Public Class RptMT0304_Out
                                     "(伝票番号：" & lblDENP.Text & ")" _
                                     )
 
-        ' Alternate shading within a slip. Since i is reset to 1 for each slip, its first line is
-        ' always white.
-        If i Mod 2 = 0 Then
+        ' Alternate shading within a slip. Since mintDenpGyo is reset to 1 for each slip, its first
+        ' line is always white.
+        If mintDenpGyo Mod 2 = 0 Then
             Detail.BackColor = Color.WhiteSmoke
         Else
             Detail.BackColor = Color.White
         End If
-        i = i + 1
+        mintDenpGyo = mintDenpGyo + 1
 
 
     End Sub
@@ -1082,7 +1086,7 @@ Public Class RptMT0304_Out
             ) Handles GrpHDENP.Format
 
         ' Restarts line shading at the start of each slip.
-        i = 1
+        mintDenpGyo = 1
 
     End Sub
 
