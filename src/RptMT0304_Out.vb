@@ -483,15 +483,12 @@ Public Class RptMT0304_Out
                 ByVal sender As Object, ByVal eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs _
                 ) Handles Me.FetchData
 
-        Dim lngCNT As Integer
         Dim blnFind As Boolean
         Dim objFindKey1(0) As Object
         Dim objFindKey2(0) As Object
         Dim objFindKey3(0) As Object
         Dim Row As System.Data.DataRow
-        Dim intCount As Integer = gDBTableM.Columns.Count
 
-        lngCNT = 0
         ' Past the last row the report ends. With an empty gDBTableM the first call ends it and no
         ' detail prints.
         If mintI > mintDitailMax - 1 Then
@@ -519,17 +516,12 @@ Public Class RptMT0304_Out
             objFindKey1(0) = CInt(Row_M("TENPO"))
             Row = gdtbTenpo.Rows.Find(objFindKey1)
 
-            Dim objCommDB As clsCommDB.mclsCommDB
-
             ' An unknown store prints message 87 instead of a name. If that message cannot be
             ' read, TENPONM is not assigned on this fetch.
             If Row Is Nothing Then
-                objCommDB = gobjCommDB
-                If objCommDB.FncGET_MSG(87, 87) = True Then
-                    Fields("TENPONM").Value = objCommDB.mstrMsg_1
+                If gobjCommDB.FncGET_MSG(87, 87) = True Then
+                    Fields("TENPONM").Value = gobjCommDB.mstrMsg_1
                 End If
-                ' Clears only the local reference. gobjCommDB itself is untouched.
-                objCommDB = Nothing
             Else
                 Fields("TENPONM").Value = Row("NM")
             End If
@@ -561,11 +553,9 @@ Public Class RptMT0304_Out
             objFindKey2(0) = CInt(Row_M("SIIRE"))
             Row = gdtbSiire.Rows.Find(objFindKey2)
             If Row Is Nothing Then
-                objCommDB = gobjCommDB
-                If objCommDB.FncGET_MSG(87, 87) = True Then
-                    Fields("SIIRENM").Value = objCommDB.mstrMsg_1
+                If gobjCommDB.FncGET_MSG(87, 87) = True Then
+                    Fields("SIIRENM").Value = gobjCommDB.mstrMsg_1
                 End If
-                objCommDB = Nothing
             Else
                 Fields("SIIRENM").Value = Row("NM")
             End If
@@ -575,11 +565,9 @@ Public Class RptMT0304_Out
             objFindKey2(0) = CInt(Row_M("CYOUAI"))
             Row = gdtbSiire.Rows.Find(objFindKey2)
             If Row Is Nothing Then
-                objCommDB = gobjCommDB
-                If objCommDB.FncGET_MSG(87, 87) = True Then
-                    Fields("CYOUAINM").Value = objCommDB.mstrMsg_1
+                If gobjCommDB.FncGET_MSG(87, 87) = True Then
+                    Fields("CYOUAINM").Value = gobjCommDB.mstrMsg_1
                 End If
-                objCommDB = Nothing
             Else
                 Fields("CYOUAINM").Value = Row("NM")
             End If
@@ -594,11 +582,9 @@ Public Class RptMT0304_Out
             objFindKey3(0) = CInt(Row_M("BUMON"))
             Row = gdtbBumon.Rows.Find(objFindKey3)
             If Row Is Nothing Then
-                objCommDB = gobjCommDB
-                If objCommDB.FncGET_MSG(87, 87) = True Then
-                    Fields("BUMONNM").Value = objCommDB.mstrMsg_1
+                If gobjCommDB.FncGET_MSG(87, 87) = True Then
+                    Fields("BUMONNM").Value = gobjCommDB.mstrMsg_1
                 End If
-                objCommDB = Nothing
             Else
                 Fields("BUMONNM").Value = Row("NM")
             End If
