@@ -639,16 +639,16 @@ Public Class RptMT0304_Out
                 Fields("ZEI").Value = "非"
             End If
             '粗利率
-            Dim decARG0 As Decimal
-            Dim decARG1 As Decimal
+            Dim decSORI As Decimal
+            Dim decUKINN As Decimal
             ' Margin rate is (retail unit price − cost unit price) ÷ retail unit price. Example:
             ' UKINN 1000, DKINN 700 gives 300 / 1000 = 0.3, shown as "30.00%".
-            decARG0 = CDec(Row_M("UKINN")) - CDec(Row_M("DKINN"))
-            decARG1 = CDec(Row_M("UKINN"))
+            decSORI = CDec(Row_M("UKINN")) - CDec(Row_M("DKINN"))
+            decUKINN = CDec(Row_M("UKINN"))
             ' A zero or negative retail price, or a negative margin, prints "??????". This also
             ' keeps the division from dividing by zero.
-            If decARG1 > 0 And decARG0 >= 0 Then
-                Fields("SORI").Value = Format(decARG0 / decARG1, "#,##0.00%")
+            If decUKINN > 0 And decSORI >= 0 Then
+                Fields("SORI").Value = Format(decSORI / decUKINN, "#,##0.00%")
             Else
                 Fields("SORI").Value = "??????"
             End If
